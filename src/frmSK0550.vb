@@ -1413,6 +1413,8 @@ Public Class frmSK0550
                         strMsg = "割引番号の入力がありません"
                     Case 4
                         strMsg = "割引名称の入力がありません"
+                    Case 5
+                        strMsg = "割引率の入力がありません"
                     Case 6
                         strMsg = "適用日付 開始の入力がありません"
                     Case 7
