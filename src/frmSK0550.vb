@@ -1621,8 +1621,6 @@ Public Class frmSK0550
         Me.txtTenpo.Text = gdtbTENPO.Rows(cboTenpo.SelectedIndex)("CD").ToString
         Me.lblTenpoNM.Text = gdtbTENPO.Rows(cboTenpo.SelectedIndex)("NM").ToString
 
-        'ﾜｲﾄﾞﾁｪｯｸ  
-        cboTenpo.Width = cboTenpo.Width - lblTenpoNM.Width
         fncGetDsp_HINWANM()
 
         '-----割引名称項目再設定

@@ -77,6 +77,7 @@ Friend NotInheritable Class Screen
         For Each f As Form In Application.OpenForms
             forms.Add(f)
         Next
+        forms.Reverse()
         For Each f As Form In forms
             If Form Is Nothing AndAlso TypeOf f Is frmSK0550 Then Form = DirectCast(f, frmSK0550)
             If Not (f.Modal AndAlso f.Visible) Then Continue For
@@ -148,11 +149,14 @@ Friend NotInheritable Class Screen
         If Not Form.IsDisposed Then Ui(Sub() Send(&H101, k, c))
     End Sub
 
-    ''' <summary>Types the text, key by key, into the focused control.</summary>
+    ''' <summary>Types the text, key by key, into the focused control (a key down, its character, the key up).</summary>
     Public Sub Type(text As String, Optional c As Control = Nothing)
         Ui(Sub()
                For Each ch As Char In text
+                   Dim k As Integer = If(Char.IsLetterOrDigit(ch) AndAlso AscW(ch) < 128, AscW(Char.ToUpper(ch)), Keys.ProcessKey)
+                   Send(&H100, k, c)
                    Send(&H102, AscW(ch), c)
+                   Send(&H101, k, c)
                Next
            End Sub)
     End Sub
