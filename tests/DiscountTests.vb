@@ -139,11 +139,13 @@ Public Class DiscountTests
     End Sub
 
     <Fact>
-    Public Sub F12_Store99999_SavesOnceWithoutDialog()
+    Public Sub F12_Store99999_SavesOnceWithoutDialog_WithTheRateBeingTyped()
         Using s As Screen = Screen.Open()
             EnterNew(s, "99999")
+            s.Ui(Sub() s.Form.mrsMEISAI.ActivePosition = New GrapeCity.Win.ElTabelle.MPosition(0, 6, 0))
+            s.Type("25")
             s.Key(Keys.F12)
-            Assert.Equal("A-1001 10,|冬のセール", Saved(99999, 12))
+            Assert.Equal("A-1001 25,|冬のセール", Saved(99999, 12))
             Assert.Equal(1L, Screen.Query("select count(*) from HINWANM").Rows(0)(0))
             Assert.Equal("割引番号 : 12 を全店に登録しました。  ", s.Ui(Function() s.Form.CntFP.mcntFPstrMsg))
             Assert.Empty(s.Messages)

@@ -255,6 +255,16 @@ Namespace GrapeCity.Win.ElTabelle
             mdgv.Focus()
         End Sub
 
+        ' Tab into the sheet: the field being left is checked first, and a failed check keeps the cursor there.
+        Protected Overrides Sub [Select](directed As Boolean, forward As Boolean)
+            Dim frm As Form = FindForm()
+            If frm IsNot Nothing AndAlso frm.ActiveControl IsNot Me Then
+                frm.ActiveControl = Me
+                If frm.ActiveControl IsNot Me Then Exit Sub
+            End If
+            MyBase.Select(directed, forward)
+        End Sub
+
         ' blnUser: キー操作なら、動く前に LeaveCell を起こす。
         Private Sub DoAction(enmAction As MKeyAction, blnUser As Boolean)
             If blnUser Then
