@@ -1178,10 +1178,10 @@ Public Class frmSK0550
         Dim xs4Read As XmlSerializer
         xs4Read = New XmlSerializer(GetType(XmlData))
 
-        Dim sr As System.IO.StreamReader
-        sr = New System.IO.StreamReader(strFilePathName, System.Text.Encoding.Default)
+        Dim sr As System.IO.StreamReader = Nothing
 
         Try
+            sr = New System.IO.StreamReader(strFilePathName, System.Text.Encoding.Default)
             Me.mXml画面定義 = CType(xs4Read.Deserialize(sr), XmlData)
             sr.Close()
 
@@ -1194,7 +1194,7 @@ Public Class frmSK0550
         Catch ex As Exception
             ' Any failure in reading, splitting or applying the definitions ends the program after
             ' this message.
-            sr.Close()
+            If sr IsNot Nothing Then sr.Close()
             Dim strMsg As String _
                = "運用設定情報の取得エラー" & vbCrLf & _
                  "プログラムを終了します"
