@@ -16,19 +16,7 @@ Namespace clsTENPO
 
         '会社の店舗 (CD, NM) をコード順に dt へ読込む
         Public Function fncSQL_DataTable_Index_Get(ByVal dt As DataTable) As Boolean
-            Dim strSQL As String = " select CD, NM from TENPO where KAISYA = :KAISYA order by CD"
-            Try
-                Dim cmd As New OracleCommand(strSQL, mcnnMate)
-                cmd.Parameters.AddWithValue("KAISYA", mintKAISYA)
-                dt.Clear()
-                Using dtr As OracleDataReader = cmd.ExecuteReader()
-                    dt.Load(dtr)
-                End Using
-            Catch ex As Exception
-                mobjcommDB.psbログ出力ERR(C_ID, strSQL)
-                Return False
-            End Try
-            Return True
+            Return fncIndex_Get(mcnnMate, mobjcommDB, C_ID, "TENPO", mintKAISYA, dt)
         End Function
 
         '渡された Select 文の結果を dt へ読込む。 戻値：False=エラー
