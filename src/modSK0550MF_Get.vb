@@ -277,6 +277,9 @@ Module modSK0550MF_Get
         Catch exc As Exception
             intRetCode = -1
             gobjCommDB.psbログ出力ERR(gstrPGMID, strSQL)
+        Finally
+            ' An insert's values go with it: the statements that follow on this command name none.
+            gobjCommDB.mcmdMate.Parameters.Clear()
         End Try
 
         Return intRetCode

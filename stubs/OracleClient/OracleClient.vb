@@ -83,10 +83,19 @@ Namespace System.Data.OracleClient
             Me.Connection = connection
         End Sub
 
-        ' :name outside '...' literals becomes @name. A transaction already ended is left out, as on Oracle.
+        ' :name outside '...' literals becomes @name. As on Oracle (ORA-01036), a parameter that the statement
+        ' does not name is refused. A transaction already ended is left out, as on Oracle.
         Private Function Cmd() As MySqlCommand
+            Dim named As New HashSet(Of String)(StringComparer.OrdinalIgnoreCase)
             mCmd.CommandText = Regex.Replace(CommandText, "'[^']*'|:(\w+)",
-                Function(m) If(m.Groups(1).Success, "@" & m.Groups(1).Value, m.Value))
+                Function(m)
+                    If Not m.Groups(1).Success Then Return m.Value
+                    named.Add("@" & m.Groups(1).Value)
+                    Return "@" & m.Groups(1).Value
+                End Function)
+            For Each p As MySqlParameter In mCmd.Parameters
+                If Not named.Contains(p.ParameterName) Then Throw New InvalidOperationException("ORA-01036: illegal variable name/number " & p.ParameterName)
+            Next
             mCmd.CommandType = CommandType
             mCmd.Connection = Connection.Cnn
             mCmd.Transaction = Nothing
