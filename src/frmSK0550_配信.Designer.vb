@@ -30,10 +30,6 @@ Partial Class frmSK0550_配信
         Me.lblMessage = New System.Windows.Forms.Label()
         Me.btnExit = New System.Windows.Forms.Button()
         Me.lbl01 = New System.Windows.Forms.Label()
-        Me.btnSelectAll = New System.Windows.Forms.Button()
-        Me.lbl05 = New System.Windows.Forms.Label()
-        Me.btnCancelAll = New System.Windows.Forms.Button()
-        Me.lbl06 = New System.Windows.Forms.Label()
         Me.btnOK = New System.Windows.Forms.Button()
         Me.lbl12 = New System.Windows.Forms.Label()
         CType(Me.dgvTenpo, System.ComponentModel.ISupportInitialize).BeginInit()
@@ -91,10 +87,6 @@ Partial Class frmSK0550_配信
         Me.Panel2.Controls.Add(Me.lblMessage)
         Me.Panel2.Controls.Add(Me.btnExit)
         Me.Panel2.Controls.Add(Me.lbl01)
-        Me.Panel2.Controls.Add(Me.btnSelectAll)
-        Me.Panel2.Controls.Add(Me.lbl05)
-        Me.Panel2.Controls.Add(Me.btnCancelAll)
-        Me.Panel2.Controls.Add(Me.lbl06)
         Me.Panel2.Controls.Add(Me.btnOK)
         Me.Panel2.Controls.Add(Me.lbl12)
         Me.Panel2.Dock = System.Windows.Forms.DockStyle.Bottom
@@ -138,54 +130,6 @@ Partial Class frmSK0550_配信
         Me.lbl01.Size = New System.Drawing.Size(78, 16)
         Me.lbl01.TabIndex = 102
         Me.lbl01.Text = "F1"
-        '
-        'btnSelectAll
-        '
-        Me.btnSelectAll.BackColor = System.Drawing.Color.FromArgb(CType(CType(255, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(192, Byte), Integer))
-        Me.btnSelectAll.Font = New System.Drawing.Font("MS UI Gothic", 11.25!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
-        Me.btnSelectAll.ForeColor = System.Drawing.Color.FromArgb(CType(CType(255, Byte), Integer), CType(CType(128, Byte), Integer), CType(CType(0, Byte), Integer))
-        Me.btnSelectAll.Location = New System.Drawing.Point(118, 48)
-        Me.btnSelectAll.Name = "btnSelectAll"
-        Me.btnSelectAll.Size = New System.Drawing.Size(80, 30)
-        Me.btnSelectAll.TabIndex = 103
-        Me.btnSelectAll.TabStop = False
-        Me.btnSelectAll.Text = "全 選択"
-        Me.btnSelectAll.UseVisualStyleBackColor = False
-        '
-        'lbl05
-        '
-        Me.lbl05.BackColor = System.Drawing.Color.FromArgb(CType(CType(192, Byte), Integer), CType(CType(192, Byte), Integer), CType(CType(255, Byte), Integer))
-        Me.lbl05.BorderStyle = System.Windows.Forms.BorderStyle.Fixed3D
-        Me.lbl05.Font = New System.Drawing.Font("MS UI Gothic", 9.0!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
-        Me.lbl05.Location = New System.Drawing.Point(118, 32)
-        Me.lbl05.Name = "lbl05"
-        Me.lbl05.Size = New System.Drawing.Size(78, 16)
-        Me.lbl05.TabIndex = 104
-        Me.lbl05.Text = "F5"
-        '
-        'btnCancelAll
-        '
-        Me.btnCancelAll.BackColor = System.Drawing.Color.Honeydew
-        Me.btnCancelAll.Font = New System.Drawing.Font("MS UI Gothic", 11.25!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
-        Me.btnCancelAll.ForeColor = System.Drawing.Color.Blue
-        Me.btnCancelAll.Location = New System.Drawing.Point(202, 48)
-        Me.btnCancelAll.Name = "btnCancelAll"
-        Me.btnCancelAll.Size = New System.Drawing.Size(80, 30)
-        Me.btnCancelAll.TabIndex = 105
-        Me.btnCancelAll.TabStop = False
-        Me.btnCancelAll.Text = "全 解除"
-        Me.btnCancelAll.UseVisualStyleBackColor = False
-        '
-        'lbl06
-        '
-        Me.lbl06.BackColor = System.Drawing.Color.FromArgb(CType(CType(192, Byte), Integer), CType(CType(192, Byte), Integer), CType(CType(255, Byte), Integer))
-        Me.lbl06.BorderStyle = System.Windows.Forms.BorderStyle.Fixed3D
-        Me.lbl06.Font = New System.Drawing.Font("MS UI Gothic", 9.0!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
-        Me.lbl06.Location = New System.Drawing.Point(202, 32)
-        Me.lbl06.Name = "lbl06"
-        Me.lbl06.Size = New System.Drawing.Size(78, 16)
-        Me.lbl06.TabIndex = 106
-        Me.lbl06.Text = "F6"
         '
         'btnOK
         '
@@ -235,10 +179,6 @@ Partial Class frmSK0550_配信
     Friend WithEvents lblMessage As System.Windows.Forms.Label
     Friend WithEvents btnExit As System.Windows.Forms.Button
     Friend WithEvents lbl01 As System.Windows.Forms.Label
-    Friend WithEvents btnSelectAll As System.Windows.Forms.Button
-    Friend WithEvents lbl05 As System.Windows.Forms.Label
-    Friend WithEvents btnCancelAll As System.Windows.Forms.Button
-    Friend WithEvents lbl06 As System.Windows.Forms.Label
     Friend WithEvents btnOK As System.Windows.Forms.Button
     Friend WithEvents lbl12 As System.Windows.Forms.Label
 

@@ -35,10 +35,6 @@ Public Class frmSK0550_配信
         Select Case e.KeyCode
             Case Windows.Forms.Keys.F1
                 Call btnExit_Click(sender, e)
-            Case Windows.Forms.Keys.F5
-                Call btnSelectAll_Click(sender, e)
-            Case Windows.Forms.Keys.F6
-                Call btnCancelAll_Click(sender, e)
             Case Windows.Forms.Keys.F12
                 Call btnOK_Click(sender, e)
         End Select
@@ -47,14 +43,6 @@ Public Class frmSK0550_配信
     Private Sub btnExit_Click(sender As System.Object, e As System.EventArgs) Handles btnExit.Click
         DialogResult = Windows.Forms.DialogResult.Cancel      ' 戻り値(処理結果)
         Me.Close()
-    End Sub
-
-    Private Sub btnSelectAll_Click(sender As System.Object, e As System.EventArgs) Handles btnSelectAll.Click
-        subSetCheck(True)
-    End Sub
-
-    Private Sub btnCancelAll_Click(sender As System.Object, e As System.EventArgs) Handles btnCancelAll.Click
-        subSetCheck(False)
     End Sub
 
     Private Sub btnOK_Click(sender As System.Object, e As System.EventArgs) Handles btnOK.Click
@@ -79,12 +67,6 @@ Public Class frmSK0550_配信
         With dgvTenpo.Rows(e.RowIndex).Cells("chkSelect")
             .Value = Not CBool(.Value)
         End With
-    End Sub
-
-    Private Sub subSetCheck(ByVal blnCheck As Boolean)
-        For Each dgvRow As DataGridViewRow In dgvTenpo.Rows
-            dgvRow.Cells("chkSelect").Value = blnCheck
-        Next
     End Sub
 
 End Class

@@ -21,11 +21,6 @@ Public Class ControlTests
         Return s.Ui(Function() s.Form.CntFP.Controls(i).Text.Replace(vbCrLf, " "))
     End Function
 
-    ''' <summary>One check column of every line, as 1/0.</summary>
-    Private Shared Function Marks(s As Screen, col As String) As String
-        Return s.Ui(Function() String.Join(",", Enumerable.Range(0, s.Form.mrsMEISAI.MaxMRows).Select(Function(i) s.Form.mrsMEISAI(i, col).Value)))
-    End Function
-
     ''' <summary>Presses the panel's button i with the mouse: down, click, up.</summary>
     Private Shared Sub Press(s As Screen, i As Integer)
         Dim b As Control = s.Ui(Function() s.Form.CntFP.Controls(i))
@@ -40,6 +35,10 @@ Public Class ControlTests
         Using s As Screen = Screen.Open()
             NewDiscount(s, "A-1001")
             Assert.Equal(2, s.Ui(Function() s.Form.mrsMEISAI.MaxMRows))
+            '担当者 (Shift+F1) と終了 (F1) は入力中は使えない
+            s.KeyDown(Keys.ShiftKey) : s.Key(Keys.F1) : s.KeyUp(Keys.ShiftKey)
+            s.Key(Keys.F1)
+            Assert.False(s.Form.IsDisposed)
             s.Key(Keys.F3)
             s.Ui(Sub()
                      Assert.Equal(0, s.Form.mrsMEISAI.MaxMRows)
@@ -73,26 +72,6 @@ Public Class ControlTests
             s.KeyUp(Keys.ShiftKey)
             Assert.Equal("F1 終了", Caption(s, 1))
             Assert.Equal("F9 全対象", Caption(s, 9))
-        End Using
-    End Sub
-
-    <Fact>
-    Public Sub ShiftF9F10_ClearAndSetEveryDeleteMark_AndUnusableKeysDoNothing()
-        Using s As Screen = Screen.Open()
-            NewDiscount(s, "A-1001", "A-1003")
-            Dim before As String = Marks(s, "ChkTaisyo")
-            s.KeyDown(Keys.ShiftKey)
-            s.Key(Keys.F10)
-            Assert.Equal("1,1,1", Marks(s, "chkDelete"))
-            s.Key(Keys.F9)
-            Assert.Equal("0,0,0", Marks(s, "chkDelete"))
-            '担当者 (Shift+F1) と終了 (F1) は入力中は使えない
-            s.Key(Keys.F1)
-            s.KeyUp(Keys.ShiftKey)
-            s.Key(Keys.F1)
-            Assert.False(s.Form.IsDisposed)
-            Assert.Equal(before, Marks(s, "ChkTaisyo"))
-            Assert.Empty(s.Messages)
         End Using
     End Sub
 

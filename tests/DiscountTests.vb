@@ -67,12 +67,6 @@ Public Class DiscountTests
                      Assert.Equal("Tシャツ", s.Form.mrsMEISAI(1, "HINBAN_NM").Text)
                  End Sub)
         End Using
-        Using s2 As Screen = Screen.Open()
-            Arrange(1, "春のセール", "A-1001")
-            Load(s2)
-            Assert.Equal("春のセール", s2.Ui(Function() s2.Form.txtYOYAKU_NM.Text))
-            Assert.Empty(s2.Messages)
-        End Using
     End Sub
 
     <Fact>

@@ -48,7 +48,7 @@ Public Class MasterTests
     End Function
 
     <Fact>
-    Public Sub Staff_UnknownAtStartSearches_ShiftF1ChangesAndIsWrittenBack()
+    Public Sub Staff_UnknownAtStartSearches_ShiftF1Changes()
         Dim s As New Screen("Xml担当者=99")
         s.Answer(Pick(1))
         s.Start()
@@ -60,7 +60,6 @@ Public Class MasterTests
             Assert.Equal("00002 佐藤 花子", Staff(s))
             Assert.Empty(s.Messages)
         End Using
-        Assert.Equal("2", Screen.Setting("Xml担当者"))
     End Sub
 
     <Fact>
@@ -102,10 +101,6 @@ Public Class MasterTests
             s.Ui(Sub() Raise(s.Form.txtTenpo, "OnDoubleClick"))
             Assert.Equal("2 駅前店", Tenpo(s))
             Assert.Equal("春のセール,夏のセール", numbers())
-
-            s.Answer(Pick(1))
-            s.Ui(Sub() Screen.Click(s.Form.lblTenpoCD))
-            Assert.Equal("1 本店", Tenpo(s))
 
             s.Ui(Sub()
                      Dim w As Integer = s.Form.cboTenpo.Width

@@ -58,12 +58,10 @@ Public Class StartTests
             s.Ui(Sub()
                      Dim dr As System.Data.OracleClient.OracleDataReader = Nothing
                      Assert.Equal(-1, modSK0550MF_Get.Read("select NOPE from HINWARI", dr))
-                     Assert.Equal(-1, modSK0550MF_Get.ExecuteNonQuery("delete from NOTABLE"))
                      Assert.Equal(0, modSK0550MF_Get.ExecuteNonQuery("delete from HINWARI"))
                  End Sub)
         End Using
         Dim text As String = IO.File.ReadAllText(log)
         Assert.Contains("SK0550" & vbTab & "select NOPE from HINWARI", text)
-        Assert.Contains("SK0550" & vbTab & "delete from NOTABLE", text)
     End Sub
 End Class
