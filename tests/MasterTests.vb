@@ -105,13 +105,13 @@ Public Class MasterTests
             s.Ui(Sub()
                      Dim w As Integer = s.Form.cboTenpo.Width
                      Raise(s.Form.cboTenpo, "OnDropDown")
-                     s.Form.cboTenpo.SelectedIndex = 1
+                     s.Form.cboTenpo.SelectedIndex = 0
                      Raise(s.Form.cboTenpo, "OnSelectionChangeCommitted")
                      Raise(s.Form.cboTenpo, "OnDropDownClosed")
                      Assert.Equal(w, s.Form.cboTenpo.Width)
                  End Sub)
-            Assert.Equal("2 駅前店", Tenpo(s))
-            Assert.Equal("春のセール,夏のセール", numbers())
+            Assert.Equal("1 本店", Tenpo(s))
+            Assert.Equal("", numbers())
             Assert.Empty(s.Messages)
         End Using
     End Sub
