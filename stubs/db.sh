@@ -8,9 +8,11 @@ up() { mariadb -uroot -e 'select 1' >/dev/null 2>&1; }
 if ! up; then
   [ -d /var/lib/mysql/mysql ] || mariadb-install-db --user=mysql --datadir=/var/lib/mysql >/dev/null
   mkdir -p /run/mysqld && chown mysql:mysql /run/mysqld
-  setsid mysqld_safe --user=mysql --bind-address=127.0.0.1 >/dev/null 2>&1 < /dev/null &
+  # A server that was killed leaves its pid file; mysqld_safe refuses to start while that pid still exists.
+  rm -f /run/mysqld/mysqld.pid
+  setsid mysqld_safe --user=mysql --bind-address=127.0.0.1 >/run/mysqld/mysqld_safe.log 2>&1 < /dev/null &
   for i in $(seq 60); do up && break; sleep 1; done
-  up || { echo "db.sh: MariaDB did not start" >&2; exit 1; }
+  up || { cat /run/mysqld/mysqld_safe.log >&2; echo "db.sh: MariaDB did not start" >&2; exit 1; }
 fi
 if [ "$1" = --reset ] || ! mariadb -uroot -e 'use nnsmate' 2>/dev/null; then
   mariadb -uroot <<'SQL'
