@@ -225,8 +225,9 @@ Public Class frmHinban
     Private Sub dgvJanList_CellContentClick(sender As Object, e As System.Windows.Forms.DataGridViewCellEventArgs) Handles dgvJanList.CellContentClick
         Dim blnSelect As Boolean
 
-        ' Header clicks arrive with RowIndex -1.
-        If e.RowIndex < 0 Then Exit Sub
+        ' Header clicks arrive with RowIndex -1. A click on the text of another column leaves the
+        ' check alone.
+        If e.RowIndex < 0 OrElse e.ColumnIndex <> chkSelect.Index Then Exit Sub
 
         blnSelect = CBool(dgvJanList.Rows(e.RowIndex).Cells("chkSelect").Value)
         dgvJanList.Rows(e.RowIndex).Cells("chkSelect").Value = Not (blnSelect)
@@ -267,6 +268,7 @@ Public Class frmHinban
                     dgvJanList.Focus()
                     lblMessage.Text = "データを選択します"
                 Else
+                    dgvJanList.DataSource = dtbView
                     lblMessage.Text = "該当の商品データはありません"
                     Me.ActiveControl = txtMaker
                 End If

@@ -740,11 +740,15 @@ Public Class frmSK0550
             If MessageBox.Show(strMsg, "確認", MessageBoxButtons.YesNo, MessageBoxIcon.Question) <> Windows.Forms.DialogResult.Yes Then
                 Exit Sub
             Else
-                ' Every line gets the percentage formula here, with no <100 split as used when a
-                ' cell is edited. The last row is the empty * entry row and is skipped.
+                ' Every line gets the same <100 split as when a cell is edited: a percentage below
+                ' 100, a yen amount from 100. The last row is the empty * entry row and is skipped.
                 For Ix As Integer = 0 To Me.mrsMEISAI.MaxMRows - 2
                     Me.mrsMEISAI(Ix, "WARIBIKI").Value = fncCheck_CInt(Me.txt割引率.Text)
-                    Me.mrsMEISAI(Ix, "NEW_UKINS").Value = GetNewUKINS(CDec(Me.mrsMEISAI(Ix, "WARIBIKI").Value), CDec(Me.mrsMEISAI(Ix, "UKINS").Value))
+                    If CDec(Me.mrsMEISAI(Ix, "WARIBIKI").Value) < 100 Then
+                        Me.mrsMEISAI(Ix, "NEW_UKINS").Value = GetNewUKINS(CDec(Me.mrsMEISAI(Ix, "WARIBIKI").Value), CDec(Me.mrsMEISAI(Ix, "UKINS").Value))
+                    Else
+                        Me.mrsMEISAI(Ix, "NEW_UKINS").Value = CDec(Me.mrsMEISAI(Ix, "UKINS").Value) - CDec(Me.mrsMEISAI(Ix, "WARIBIKI").Value)
+                    End If
 
                 Next
                 Return
@@ -917,9 +921,9 @@ Public Class frmSK0550
 
         intRet = 0
         For Ix As Integer = 0 To Me.mrsMEISAI.MaxMRows - 2
-            ' Only lines whose chkDelete converts to 1 are left out. Returns the count from the
-            ' last insert; 0 or less stops the loop, and Execute then rolls back.
-            If CInt(Me.mrsMEISAI(Ix, "chkDelete").Value) <> 1 Then
+            ' Lines whose chkDelete is nonzero are left out. Returns the count from the last
+            ' insert; 0 or less stops the loop, and Execute then rolls back.
+            If CInt(Me.mrsMEISAI(Ix, "chkDelete").Value) = 0 Then
                 With gobjHINWARI
                     .gintKAISYA = gintIni会社
                     .gintTENPO = intTenpo

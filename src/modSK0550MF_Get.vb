@@ -38,8 +38,7 @@ Module modSK0550MF_Get
             .fncSQL_DataTable_Index_Get(gdtbTENPO)
         End With
 
-        ' The sort swaps gdtbTENPO for a new sorted table, so it has to run before the control is
-        ' bound. Any reference taken earlier now points at a cleared table.
+        ' The sort refills gdtbTENPO in name order, so a control bound earlier follows it.
         If gintDispSort_03 = 1 Then '2014/04/12   
             SubCboBox_Sort(gdtbTENPO)
         End If
@@ -195,8 +194,9 @@ Module modSK0550MF_Get
     End Function
 
     ''' <summary>
-    ''' ByRef lets the caller's variable receive the sorted copy. Clone carries over the columns and
-    ''' primary key, and ImportRow adds the rows in ascending NM order.
+    ''' Clone carries over the columns and primary key, and ImportRow adds the rows in ascending NM
+    ''' order. The sorted rows are then put back into the same table, so whatever is bound to it keeps
+    ''' its items.
     ''' </summary>
     Private Sub SubCboBox_Sort(ByRef dtbtable As DataTable)
 
@@ -218,9 +218,12 @@ Module modSK0550MF_Get
         Next
         'オリジナルテーブル内、データクリア
         dtbtable.Clear()
+        dataV.Sort = ""
 
-        'ソート済みテーブルをオリジナルに上書き
-        dtbtable = tempT
+        'ソート済みデータをオリジナルに戻す
+        For Each dr As DataRow In tempT.Rows
+            dtbtable.ImportRow(dr)
+        Next
     End Sub
 
     '------------------------------------------------------------------------------------------

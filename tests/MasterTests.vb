@@ -34,9 +34,9 @@ Public Class MasterTests
                End Sub
     End Function
 
-    'ダブルクリック、ドロップダウンの確定
-    Private Shared Sub Raise(c As Control, name As String)
-        c.GetType().GetMethod(name, BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(c, New Object() {EventArgs.Empty})
+    'ダブルクリック、ドロップダウンの確定、マウスの押し離し
+    Private Shared Sub Raise(c As Control, name As String, Optional e As EventArgs = Nothing)
+        c.GetType().GetMethod(name, BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(c, New Object() {If(e, EventArgs.Empty)})
     End Sub
 
     Private Shared Function Staff(s As Screen) As String
@@ -173,7 +173,11 @@ Public Class MasterTests
             Dim drive As Action = Sub()
                                       s.Answer(Pick(1)) : s.Key(Keys.Home, hb.txtMaker)
                                       s.Answer(Pick(1)) : s.Key(Keys.Home, hb.txtBumon)
-                                      s.Key(Keys.F10, hb.dgvJanList) : tick()
+                                      s.Key(Keys.F10, hb.dgvJanList)
+                                      '品名の文字を押しても選択は変わらない
+                                      Dim cell As Rectangle = hb.dgvJanList.GetCellDisplayRectangle(1, 2, False)
+                                      Dim m As New MouseEventArgs(MouseButtons.Left, 1, cell.X + 8, cell.Y + cell.Height \ 2, 0)
+                                      Raise(hb.dgvJanList, "OnMouseDown", m) : Raise(hb.dgvJanList, "OnMouseUp", m) : Raise(hb.dgvJanList, "OnMouseClick", m) : tick()
                                       listed = String.Join(",", hb.dgvJanList.Rows.Cast(Of DataGridViewRow).Select(Function(r) r.Cells("HINBAN").Value))
                                       s.Key(Keys.F6, hb.dgvJanList) : tick()
                                       s.Key(Keys.F5, hb.dgvJanList) : tick()
@@ -195,8 +199,19 @@ Public Class MasterTests
             Dim sheet = Function() s.Ui(Function() String.Join(",", Enumerable.Range(0, s.Form.mrsMEISAI.MaxMRows).Select(Function(i) s.Form.mrsMEISAI(i, "HINBAN").Text)))
             Assert.Equal("A-1001,A-1002,", sheet())
 
-            s.Answer(Sub(f) f.BeginInvoke(New Action(Sub() s.Key(Keys.F1, DirectCast(f, frmHinban).txtMaker))))
+            '該当なしの検索は前の一覧を残さない
+            Dim left As Integer = -1
+            s.Answer(Sub(f) f.BeginInvoke(New Action(Sub()
+                                                         hb = DirectCast(f, frmHinban)
+                                                         hb.txtMaker.Text = "1" : hb.txtBumon.Text = "1"
+                                                         s.Key(Keys.F10, hb.dgvJanList)
+                                                         hb.txtMaker.Text = "3"
+                                                         s.Key(Keys.F10, hb.dgvJanList)
+                                                         left = hb.dgvJanList.RowCount
+                                                         s.Key(Keys.F1, hb.txtMaker)
+                                                     End Sub)))
             s.Key(Keys.F5)
+            Assert.Equal(0, left)
             Assert.Equal("A-1001,A-1002,", sheet())
         End Using
     End Sub
