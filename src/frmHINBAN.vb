@@ -309,7 +309,7 @@ Public Class frmHinban
 
         ' The store filter is applied only when the store is not 99999 (the top of txtTenpo's
         ' range) and gintSyohnTenpoLock is 0; otherwise rows from every store are searched.
-        If intTenpo <> 99999 And gintSyohnTenpoLock = 0 Then
+        If intTenpo <> C_本部店舗 And gintSyohnTenpoLock = 0 Then
             strSQL = strSQL & "   AND A.TENPO = " & intTenpo.ToString
         End If
 

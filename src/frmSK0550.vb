@@ -19,7 +19,7 @@ Public Class frmSK0550
 
 #Region "--- クラス変数 -------------------------------------------------------------------------"
     'Fキー制御
-    Private mblnFkeyUse(24) As Boolean 'Fキーフレーム制御
+    Private mblnFkeyUse(C_MAX_Fkey) As Boolean 'Fキーフレーム制御
     Private mblnChk_Cancel As Boolean  'キャンセル判定
     Private mblnERR_On As Boolean 'Value Check 用
 
@@ -27,7 +27,7 @@ Public Class frmSK0550
     Private mblnFlgUpKey As Boolean 'True時、キーの↑で動作している
 
     'コントロール配列
-    Private mctrlKey(7) As Control
+    Private mctrlKey(C_MAX_項目) As Control
 
     'Xml 定義ファイル
     Private mXml画面定義 As XmlData
@@ -194,7 +194,7 @@ Public Class frmSK0550
         subMF_Index_Get_WariNM(Me.txtTenpo.Text, Me.cboYOYAKU)
 
         '初期処理店舗セット
-        If gintIni処理店舗 <> 99999 Then
+        If gintIni処理店舗 <> C_本部店舗 Then
             ' Any value other than 99999 fixes the working store. The store fields are then
             ' locked, and focus starts at the discount number.
             Me.txtTenpo.Text = gintIni処理店舗.ToString
@@ -217,7 +217,7 @@ Public Class frmSK0550
     Private Sub subFkey_Function()
 
         '変更可のFkey制御
-        For i As Integer = 1 To 24
+        For i As Integer = 1 To C_MAX_Fkey
             Me.CntFP.mcntFPintF_FUNC(i) = mblnFkeyUse(i)
         Next
 
@@ -241,7 +241,7 @@ Public Class frmSK0550
             With Me
                 'キー操作制御
                 If .pnlKey.Enabled = False Then .pnlKey.Enabled = True
-                If gintIni処理店舗 = 99999 AndAlso Not .txtTenpo.Enabled Then
+                If gintIni処理店舗 = C_本部店舗 AndAlso Not .txtTenpo.Enabled Then
                     If .txtTenpo.Enabled = False Then .txtTenpo.Enabled = True
                     If .cboTenpo.Enabled = False Then .cboTenpo.Enabled = True
                 End If
@@ -345,7 +345,7 @@ Public Class frmSK0550
             mblnChk_Cancel = False
             'ｸﾘｺﾞｰｸ対応
             NnsTextBox.NnsTextBox.NnsExitCheckSh = True
-        ElseIf 1 = intI Or 3 = intI Or 13 = intI Then
+        ElseIf F終了 = intI Or F中止 = intI Or F担当 = intI Then
             'ｸﾘｺﾞｰｸ対応
             NnsTextBox.NnsTextBox.NnsExitCheckSh = False
             mblnChk_Cancel = True
@@ -649,9 +649,9 @@ Public Class frmSK0550
         Dim frm配信 As frmSK0550_配信
         ' Store 99999 means all stores. The data is written once under TENPO 99999 instead of once
         ' per store, and no store selection dialog is shown.
-        If Me.txtTenpo.Text = 99999.ToString Then
+        If Me.txtTenpo.Text = C_本部店舗.ToString Then
             ReDim ArrintTenpo(0)
-            ArrintTenpo(0) = 99999
+            ArrintTenpo(0) = C_本部店舗
             intRecord = 1
             CntFP.mcntFPstrMsg = "品番割引データ作成中・・・"
         Else
@@ -687,7 +687,7 @@ Public Class frmSK0550
             'キャッシュデータ更新
             subMF_Index_Get_WariNM(Me.txtTenpo.Text, Me.cboYOYAKU)
             strMsg = "割引番号 : " + Me.txtYOYAKU.Text + " を  配信店舗数 : " + intRecord.ToString + "件に登録しました。"
-            If Me.txtTenpo.Text = 99999.ToString Then
+            If Me.txtTenpo.Text = C_本部店舗.ToString Then
                 strMsg = "割引番号 : " + Me.txtYOYAKU.Text + " を全店に登録しました。  "
             End If
             CntFP.mcntFPstrMsg = strMsg
@@ -1127,7 +1127,7 @@ Public Class frmSK0550
 
 
             'Fキーセット
-            For Ix As Integer = 1 To 24
+            For Ix As Integer = 1 To C_MAX_Fkey
                 ' Copies the panel's initial on/off state back so that mblnFkeyUse starts in sync.
                 ' ByRef fills the caller's array.
                 blnFkeyUse(Ix) = .mcntFPintF_FUNC(Ix)
@@ -1377,7 +1377,7 @@ Public Class frmSK0550
 
     Private Sub txtTenpo_Validated(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtTenpo.Validated
 
-        If fncCheck_CInt(Me.txtTenpo.Text) = 99999 Then
+        If fncCheck_CInt(Me.txtTenpo.Text) = C_本部店舗 Then
             lblTenpoNM.Text = "全 店舗"
         Else : lblTenpoNM.Text = fncGetNM_MyTable(gdtbTENPO, fncCheck_CInt(Me.txtTenpo.Text))
         End If
@@ -1433,10 +1433,10 @@ Public Class frmSK0550
             mctrlKey(Ix).Focus()
             Return False
         End If
-        If Me.txtTenpo.Text <> 99999.ToString Then
-            ' "未登録" is the name fncGetNM_MyTable gives for a code it does not find. 99999 is
+        If Me.txtTenpo.Text <> C_本部店舗.ToString Then
+            ' C_NM_NG is the name fncGetNM_MyTable gives for a code it does not find. 99999 is
             ' skipped because it stands for all stores.
-            If fncGetNM_MyTable(gdtbTENPO, Me.txtTenpo.Text) = "未登録" Then
+            If fncGetNM_MyTable(gdtbTENPO, Me.txtTenpo.Text) = C_NM_NG Then
                 strMsg = "店舗番号の登録がありません"
                 Ix = 2
             End If
@@ -1461,7 +1461,7 @@ Public Class frmSK0550
                 mblnChk_Cancel = True
                 Select Case Ix
                     Case 2 ' 店舗
-                        If gintIni処理店舗 <> 99999 Then
+                        If gintIni処理店舗 <> C_本部店舗 Then
                             mctrlKey(Ix).Text = gintIni処理店舗.ToString
                             Me.lblTenpoNM.Text = fncGetNM_MyTable(gdtbTENPO, gintIni処理店舗)
                         Else
@@ -1817,7 +1817,7 @@ Public Class frmSK0550
                 Else
                     Me.mrsMEISAI(intActiveMRowIndex, "MAKER_NM").Text _
                                                     = fncGetNM_MyTable(gdtbMAKER, Me.mrsMEISAI(intActiveMRowIndex, "MAKER").Value)
-                    If Me.mrsMEISAI(intActiveMRowIndex, "MAKER_NM").Text = "未登録" Then
+                    If Me.mrsMEISAI(intActiveMRowIndex, "MAKER_NM").Text = C_NM_NG Then
                         If Not mblnChk_Cancel Then
                             MessageBox.Show("メーカー未登録です", "確認", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                         End If
@@ -2334,7 +2334,7 @@ Public Class frmSK0550
         ' The store filter is only added for a single store, and only when gintSyohnTenpoLock is
         ' 0. For 99999 the product is matched in any store. ROWNUM = 1 takes one match when
         ' several rows exist.
-        If Not (udtSYOHN.mintTENPO = 99999) And gintSyohnTenpoLock = 0 Then
+        If Not (udtSYOHN.mintTENPO = C_本部店舗) And gintSyohnTenpoLock = 0 Then
             strSQL += "   and TENPO   =  " & udtSYOHN.mintTENPO
         End If
         strSQL += "   and  DELDATE = 0"
