@@ -429,12 +429,12 @@ Public Class frmSK0550
         '各項目Dataを Xml形式に再設定する
         With mXml画面定義
 
-            .Xml店舗 = fncMake1Line(gudt項目Data(2))
-            .Xml割引番号 = fncMake1Line(gudt項目Data(3))
-            .Xml割引名称 = fncMake1Line(gudt項目Data(4))
-            .Xml割引率 = fncMake1Line(gudt項目Data(5))
-            .Xml適用日付_From = fncMake1Line(gudt項目Data(6))
-            .Xml適用日付_To = fncMake1Line(gudt項目Data(7))
+            .Xml店舗 = fncMake1Line(gudt項目Data(KeyCtrl.店舗))
+            .Xml割引番号 = fncMake1Line(gudt項目Data(KeyCtrl.割引番号))
+            .Xml割引名称 = fncMake1Line(gudt項目Data(KeyCtrl.割引名称))
+            .Xml割引率 = fncMake1Line(gudt項目Data(KeyCtrl.割引率))
+            .Xml適用日付_From = fncMake1Line(gudt項目Data(KeyCtrl.適用日付_From))
+            .Xml適用日付_To = fncMake1Line(gudt項目Data(KeyCtrl.適用日付_To))
         End With
 
 
@@ -1025,14 +1025,14 @@ Public Class frmSK0550
             .txtSDate_To.Tag = KeyCtrl.適用日付_To
 
             'キー制御をするオブジェクト配列
-            mctrlKey(2) = .txtTenpo
+            mctrlKey(KeyCtrl.店舗) = .txtTenpo
             ' Only slots 2–7 are used, matching gudt項目Data 2–7. Slots 0 and 1 of gudt項目Data hold
             ' the title and printer.
-            mctrlKey(3) = .txtYOYAKU
-            mctrlKey(4) = .txtYOYAKU_NM
-            mctrlKey(5) = .txt割引率
-            mctrlKey(6) = .txtSDate_From
-            mctrlKey(7) = .txtSDate_To
+            mctrlKey(KeyCtrl.割引番号) = .txtYOYAKU
+            mctrlKey(KeyCtrl.割引名称) = .txtYOYAKU_NM
+            mctrlKey(KeyCtrl.割引率) = .txt割引率
+            mctrlKey(KeyCtrl.適用日付_From) = .txtSDate_From
+            mctrlKey(KeyCtrl.適用日付_To) = .txtSDate_To
 
         End With
 
@@ -1217,22 +1217,22 @@ Public Class frmSK0550
         Dim strData As String()
 
         strData = Split(mXml画面定義.Xml店舗, ",")
-        Call sub各項目定義変換処理(strData, 2)
+        Call sub各項目定義変換処理(strData, KeyCtrl.店舗)
 
         strData = Split(mXml画面定義.Xml割引番号, ",")
-        Call sub各項目定義変換処理(strData, 3)
+        Call sub各項目定義変換処理(strData, KeyCtrl.割引番号)
 
         strData = Split(mXml画面定義.Xml割引名称, ",")
-        Call sub各項目定義変換処理(strData, 4)
+        Call sub各項目定義変換処理(strData, KeyCtrl.割引名称)
 
         strData = Split(mXml画面定義.Xml割引率, ",")
-        Call sub各項目定義変換処理(strData, 5)
+        Call sub各項目定義変換処理(strData, KeyCtrl.割引率)
 
         strData = Split(mXml画面定義.Xml適用日付_From, ",")
-        Call sub各項目定義変換処理(strData, 6)
+        Call sub各項目定義変換処理(strData, KeyCtrl.適用日付_From)
 
         strData = Split(mXml画面定義.Xml適用日付_To, ",")
-        Call sub各項目定義変換処理(strData, 7)
+        Call sub各項目定義変換処理(strData, KeyCtrl.適用日付_To)
 
     End Sub
 
@@ -1258,12 +1258,12 @@ Public Class frmSK0550
     Private Sub sub画面項目セット処理()
 
         With Me
-            subSet画面項目属性(2, .lblTenpoCD, .txtTenpo, .lblTenpoNM)
-            subSet画面項目属性(3, .lbl特売CD, .txtYOYAKU, Nothing)
-            subSet画面項目属性(4, Nothing, .txtYOYAKU_NM, Nothing)
-            subSet画面項目属性(5, Nothing, .txt割引率, Nothing)
-            subSet画面項目属性(6, .lblSDate, .txtSDate_From, Nothing)
-            subSet画面項目属性(7, .lblSDate, .txtSDate_To, Nothing)
+            subSet画面項目属性(KeyCtrl.店舗, .lblTenpoCD, .txtTenpo, .lblTenpoNM)
+            subSet画面項目属性(KeyCtrl.割引番号, .lbl特売CD, .txtYOYAKU, Nothing)
+            subSet画面項目属性(KeyCtrl.割引名称, Nothing, .txtYOYAKU_NM, Nothing)
+            subSet画面項目属性(KeyCtrl.割引率, Nothing, .txt割引率, Nothing)
+            subSet画面項目属性(KeyCtrl.適用日付_From, .lblSDate, .txtSDate_From, Nothing)
+            subSet画面項目属性(KeyCtrl.適用日付_To, .lblSDate, .txtSDate_To, Nothing)
 
 
         End With
@@ -1407,21 +1407,21 @@ Public Class frmSK0550
         Dim strMsg As String = ""
 
         ' The first empty field stops the scan, and its index is used to refocus it.
-        For Ix = 2 To 7
+        For Ix = KeyCtrl.店舗 To KeyCtrl.適用日付_To
             If mctrlKey(Ix).Text = "" Then
                 Select Case Ix
 
-                    Case 2
+                    Case KeyCtrl.店舗
                         strMsg = "店舗番号の入力がありません"
-                    Case 3
+                    Case KeyCtrl.割引番号
                         strMsg = "割引番号の入力がありません"
-                    Case 4
+                    Case KeyCtrl.割引名称
                         strMsg = "割引名称の入力がありません"
-                    Case 5
+                    Case KeyCtrl.割引率
                         strMsg = "割引率の入力がありません"
-                    Case 6
+                    Case KeyCtrl.適用日付_From
                         strMsg = "適用日付 開始の入力がありません"
-                    Case 7
+                    Case KeyCtrl.適用日付_To
                         strMsg = "適用日付 終了の入力がありません"
                 End Select
                 Exit For
@@ -1438,7 +1438,7 @@ Public Class frmSK0550
             ' skipped because it stands for all stores.
             If fncGetNM_MyTable(gdtbTENPO, Me.txtTenpo.Text) = C_NM_NG Then
                 strMsg = "店舗番号の登録がありません"
-                Ix = 2
+                Ix = KeyCtrl.店舗
             End If
         End If
 
@@ -1453,14 +1453,14 @@ Public Class frmSK0550
 
     Private Sub subInit_KeyControl(ByVal bln初期化 As Boolean)
 
-        For Ix As Integer = 2 To 7
+        For Ix As Integer = KeyCtrl.店舗 To KeyCtrl.適用日付_To
             ' With bln初期化 True every header field is reset; otherwise only the fields whose
             ' intInit is above 0.
             If 0 < gudt項目Data(Ix).intInit Or bln初期化 Then
                 'ｷｬﾝｾﾙﾌﾗｸﾞの設定
                 mblnChk_Cancel = True
                 Select Case Ix
-                    Case 2 ' 店舗
+                    Case KeyCtrl.店舗
                         If gintIni処理店舗 <> C_本部店舗 Then
                             mctrlKey(Ix).Text = gintIni処理店舗.ToString
                             Me.lblTenpoNM.Text = fncGetNM_MyTable(gdtbTENPO, gintIni処理店舗)
@@ -1471,7 +1471,7 @@ Public Class frmSK0550
 
                     ' A blank strNewSet is treated as "0". "0" shows 0000/00/00; any other value
                     ' shows today's date.
-                    Case 6  '*-- 日付 
+                    Case KeyCtrl.適用日付_From  '*-- 日付 
                         If Trim(gudt項目Data(Ix).strNewSet) = "" Then
                             gudt項目Data(Ix).strNewSet = "0"
                         End If
@@ -1482,7 +1482,7 @@ Public Class frmSK0550
                             mctrlKey(Ix).Text = Format(Today, "yyyy/MM/dd")
                         End If
 
-                    Case 7  '*-- 日付 
+                    Case KeyCtrl.適用日付_To  '*-- 日付 
                         ' 9999/99/99 marks an open-ended period.
                         mctrlKey(Ix).Text = "9999/99/99"
 
@@ -1504,7 +1504,7 @@ Public Class frmSK0550
         mblnChk_Cancel = True
 
         '初回起動時の表示項目へのセット
-        For Ix As Integer = 2 To 7
+        For Ix As Integer = KeyCtrl.店舗 To KeyCtrl.適用日付_To
             ' Focus goes to the first item, in 2 to 7 order, whose intFocus is above 0. The
             ' discount number is the fallback.
             If 0 < gudt項目Data(Ix).intFocus Then
@@ -1514,7 +1514,7 @@ Public Class frmSK0550
                 Exit Sub
             End If
         Next
-        mctrlKey(3).Focus()
+        mctrlKey(KeyCtrl.割引番号).Focus()
         mblnChk_Cancel = False
 
     End Sub
@@ -2289,7 +2289,7 @@ Public Class frmSK0550
             With Me
                 .txtYOYAKU_NM.Text = ""
                 ' Dates are only preset for a new number when the strNewSet of item 6 is 1.
-                If 1 = fncCheck_CInt(gudt項目Data(6).strNewSet) Then
+                If 1 = fncCheck_CInt(gudt項目Data(KeyCtrl.適用日付_From).strNewSet) Then
                     .txtSDate_From.Text = Format(Today, "yyyy/MM/dd")
                     .txtSDate_To.Text = "9999/99/99"
                 End If
