@@ -287,7 +287,6 @@ Public Class frmHinban
         Dim intTenpo As Integer
         Dim strSQL As String
 
-        intTenpo = 0
         intMaker = modMyTool.fncCheck_CInt(txtMaker.Text)
         intBumon = modMyTool.fncCheck_CInt(txtBumon.Text)
 

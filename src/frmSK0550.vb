@@ -88,8 +88,6 @@ Public Class frmSK0550
     End Sub
 
     Private Sub frmSK0550_Load(sender As System.Object, e As System.EventArgs) Handles MyBase.Load
-        Dim strMsg As String = ""
-
         'データベースオープン
         If gobjCommDB Is Nothing Then
             gobjCommDB = New clsCommDB.mclsCommDB
@@ -628,8 +626,6 @@ Public Class frmSK0550
         Dim intRecord As Integer
 
         Dim strMsg As String = ""
-        Dim strMsgTitle As String = ""
-        Dim intCode As Integer = 0
 
         mblnDoubleAction = True
 
@@ -705,8 +701,6 @@ Public Class frmSK0550
     End Function
 
     Private Function fncMake1Line(ByVal udt項目Data As 項目) As String
-        Dim strRet As String
-
         Dim strWork As String = udt項目Data.strName
         ' Builds one line of nine comma-separated fields. Example: name 店舗, level 1, init 1, index
         ' 0, tab stop 1, focus 0 and new value 0 give "店舗,0001,0001,0000,0001,00000,
@@ -720,8 +714,7 @@ Public Class frmSK0550
         strWork = strWork + "," + udt項目Data.strMemo1
         strWork = strWork + "," + udt項目Data.strMemo2
 
-        strRet = strWork
-        Return strRet
+        Return strWork
     End Function
 
     Private Sub Set割引額()
@@ -816,7 +809,6 @@ Public Class frmSK0550
         Dim flgRet, flgChk As Boolean
         Dim intRet, intRet2 As Integer
         Dim intTenpo As Integer
-        Dim strSQL As String = ""
         flgRet = True
         flgChk = True
 
@@ -969,7 +961,7 @@ Public Class frmSK0550
 
             .gudtHINWANM.intSTRDATE = fncCheck_CInt(txtSDate_From.Text)
             .gudtHINWANM.intENDDATE = fncCheck_CInt(txtSDate_To.Text)
-            .gudtHINWANM.strNM = CStr(Me.txtYOYAKU_NM.Text)
+            .gudtHINWANM.strNM = Me.txtYOYAKU_NM.Text
 
             .gintTNMTNO = gintIni端末
             .gstrPGMID = gstrPGMID
@@ -1902,7 +1894,6 @@ Public Class frmSK0550
     ''' Returns "" on success, or the not-registered message.
     ''' </summary>
     Private Function fncCell_HINBAN(ByVal intMRow As Integer) As String
-        Dim strRet As String = ""
         Dim udt As clsSYOHN.mclsSYOHN.Data = Nothing
 
         udt.mintKAISYA = gintIni会社
@@ -1926,7 +1917,7 @@ Public Class frmSK0550
             Me.mrsMEISAI(intMRow, "WARIBIKI").Value = CDec(Me.txt割引率.Text)
         End If
 
-        Return strRet
+        Return ""
 
 
     End Function
@@ -1980,10 +1971,8 @@ Public Class frmSK0550
     ''' </summary>
     Private Function GetNewUKINS(ByVal decWARIBIKI As Decimal, ByVal decUKINS As Decimal) As Decimal
 
-        Dim decDecimal As Decimal = decUKINS * decWARIBIKI / 100
-
         With gobj共通4Out5In
-            .mdecInData = decDecimal
+            .mdecInData = decUKINS * decWARIBIKI / 100
             .mintInType = gint割引端数処理
             .mintInKETA = 0
             .sub4Out5In()
@@ -2097,8 +2086,6 @@ Public Class frmSK0550
     End Sub
     '----処理データを取得
     Private Function fncGet_1伝票(ByRef dtb As DataTable) As Integer
-        Dim blnFind As Boolean = False
-
         ' Cleared first, so the returned count covers only this store and number.
         dtb.Clear()
         With gobjHINWARI
@@ -2108,7 +2095,7 @@ Public Class frmSK0550
 
         End With
 
-        blnFind = gobjHINWARI.FncHinWari_Raed_DT1(dtb)
+        gobjHINWARI.FncHinWari_Raed_DT1(dtb)
         Return dtb.Rows.Count
 
     End Function

@@ -2,10 +2,8 @@ Option Explicit On
 Option Strict On
 
 Imports System.Data
-Imports System.Data.SqlTypes
 Imports System.Data.OracleClient
 Imports MyTool=SK0550.modMyTool
-Imports Cmd=SK0550.modSK0550
 Module modSK0550MF_Get
 
     ''' <summary>
