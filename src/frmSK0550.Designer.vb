@@ -30,7 +30,7 @@ Partial Class frmSK0550
         Me.cboYOYAKU = New System.Windows.Forms.ComboBox
         Me.txtYOYAKU = New NnsTextBox.NnsTextBox
         Me.lbl特売CD = New System.Windows.Forms.Label
-        Me.Label1 = New System.Windows.Forms.Label
+        Me.lblSDate_To = New System.Windows.Forms.Label
         Me.txtSDate_To = New NnsTextBox.NnsTextBox
         Me.cboTenpo = New System.Windows.Forms.ComboBox
         Me.txtTenpo = New NnsTextBox.NnsTextBox
@@ -77,7 +77,7 @@ Partial Class frmSK0550
         Me.pnlKey.Controls.Add(Me.cboYOYAKU)
         Me.pnlKey.Controls.Add(Me.txtYOYAKU)
         Me.pnlKey.Controls.Add(Me.lbl特売CD)
-        Me.pnlKey.Controls.Add(Me.Label1)
+        Me.pnlKey.Controls.Add(Me.lblSDate_To)
         Me.pnlKey.Controls.Add(Me.txtSDate_To)
         Me.pnlKey.Controls.Add(Me.cboTenpo)
         Me.pnlKey.Controls.Add(Me.txtTenpo)
@@ -210,16 +210,16 @@ Partial Class frmSK0550
         Me.lbl特売CD.Text = "管理番号*:"
         Me.lbl特売CD.TextAlign = System.Drawing.ContentAlignment.MiddleRight
         '
-        'Label1
+        'lblSDate_To
         '
-        Me.Label1.BorderStyle = System.Windows.Forms.BorderStyle.Fixed3D
-        Me.Label1.Font = New System.Drawing.Font("ＭＳ ゴシック", 11.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
-        Me.Label1.Location = New System.Drawing.Point(848, 28)
-        Me.Label1.Name = "Label1"
-        Me.Label1.Size = New System.Drawing.Size(32, 21)
-        Me.Label1.TabIndex = 13
-        Me.Label1.Text = "～"
-        Me.Label1.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
+        Me.lblSDate_To.BorderStyle = System.Windows.Forms.BorderStyle.Fixed3D
+        Me.lblSDate_To.Font = New System.Drawing.Font("ＭＳ ゴシック", 11.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
+        Me.lblSDate_To.Location = New System.Drawing.Point(848, 28)
+        Me.lblSDate_To.Name = "lblSDate_To"
+        Me.lblSDate_To.Size = New System.Drawing.Size(32, 21)
+        Me.lblSDate_To.TabIndex = 13
+        Me.lblSDate_To.Text = "～"
+        Me.lblSDate_To.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
         '
         'txtSDate_To
         '
@@ -444,7 +444,7 @@ Partial Class frmSK0550
     Friend WithEvents lblTenpoNM As System.Windows.Forms.Label
     Friend WithEvents lblTenpoCD As System.Windows.Forms.Label
     Friend WithEvents txtSDate_To As NnsTextBox.NnsTextBox
-    Friend WithEvents Label1 As System.Windows.Forms.Label
+    Friend WithEvents lblSDate_To As System.Windows.Forms.Label
     Friend WithEvents txtYOYAKU As NnsTextBox.NnsTextBox
     Friend WithEvents lbl特売CD As System.Windows.Forms.Label
     Friend WithEvents txtYOYAKU_NM As NnsTextBox.NnsTextBox

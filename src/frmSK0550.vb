@@ -117,7 +117,7 @@ Public Class frmSK0550
         Me.txtSDate_To.Visible = False
         ' The end date field and its ～ label are only hidden. The end date still holds its value,
         ' is filled from HINWANM and is written on save.
-        Me.Label1.Visible = False
+        Me.lblSDate_To.Visible = False
 
 
     End Sub
