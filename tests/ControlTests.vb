@@ -1,6 +1,6 @@
 Imports System.Reflection
 
-''' <summary>Jobs 12 F3 中止 and 14 Shift (second key row), and the rules of the key panel and the date field.</summary>
+''' <summary>F3 中止 and Shift (second key row), and the rules of the key panel and the date field.</summary>
 Public Class ControlTests
 
     ''' <summary>Commits the header of a new discount for store 2 and enters the given parts of maker 1.</summary>

@@ -1,6 +1,6 @@
 Imports System.Reflection
 
-''' <summary>Jobs 4 割引番号, 6 見出しチェック, 11 F12 実行, and the rules of Execute.</summary>
+''' <summary>割引番号, 見出しチェック, F12 実行, and the rules of Execute.</summary>
 Public Class DiscountTests
 
     ''' <summary>Discount 5 of a store: header and lines (maker 1, 10%).</summary>

@@ -1,7 +1,7 @@
 Imports System.Reflection
 Imports frmMASTER_GET
 
-''' <summary>Jobs 2 担当者, 3 店舗, 5 日付, 8 F5 品番検索, and the rules of their searches.</summary>
+''' <summary>担当者, 店舗, 日付, F5 品番検索, and the rules of their searches.</summary>
 Public Class MasterTests
 
     Private Shared Function Ctl(Of T As Control)(f As Form, name As String) As T

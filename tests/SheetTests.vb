@@ -1,6 +1,6 @@
 Imports System.Reflection
 
-''' <summary>Jobs 7 line entry, 9 F6 割引 and 10 the check columns, and the sheet's line rules.</summary>
+''' <summary>Line entry, F6 割引 and the check columns, and the sheet's line rules.</summary>
 Public Class SheetTests
 
     ' Store 1 as set, discount 12, rate 10, dates as they are: a new discount with its * row.

@@ -1,4 +1,4 @@
-''' <summary>Jobs 1 Start and 13 F1 終了, and the database rule they rest on.</summary>
+''' <summary>Start and F1 終了, and the database rule they rest on.</summary>
 Public Class StartTests
 
     <Fact>
