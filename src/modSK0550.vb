@@ -23,7 +23,7 @@ Module modSK0550
     Public gintIni端末 As Integer
     Public gstrIni端末名称 As String
     Public glngIni担当者 As Long
-    Public gintInt複数起動 As Integer        '複数起動
+    Public gintIni複数起動 As Integer        '複数起動
     Public gstrIniオラクル As String
     Public gstrIniCSV_READ_PATH As String    'Readデータパス
     Public gstrIniCSV_READ_PATHLast As String 'Readデータパス（↑の前回入力保存）
@@ -212,7 +212,7 @@ Module modSK0550
         '担当者
         glngIni担当者 = gobjCommDB.Xml初期設定.Xml担当者
         '複数起動
-        gintInt複数起動 = gobjCommDB.Xml初期設定.Xml複数起動
+        gintIni複数起動 = gobjCommDB.Xml初期設定.Xml複数起動
 
         'オラクル
         gstrIniオラクル = gobjCommDB.Xml初期設定.Xmlオラクル
